@@ -164,8 +164,7 @@ Public Class MangaViewerForm
       If System.IO.File.Exists("./tag.txt") Then
 
          Dim sSS As StreamReader
-         ' Read as Shift_JIS, while saveTag writes Encoding.Default. The two agree only where the
-         ' system code page is Shift_JIS.
+         ' Read as Shift_JIS with CR LF lines, the layout saveTag writes.
          sSS = New StreamReader("./tag.txt", System.Text.Encoding.GetEncoding("shift_jis"))
          Dim stringSaveTag As String
          stringSaveTag = sSS.ReadToEnd()
@@ -517,7 +516,8 @@ Public Class MangaViewerForm
 
    Public Sub saveTag()
 
-      Dim sw As New System.IO.StreamWriter("./tag.txt", False, System.Text.Encoding.Default)
+      Dim sw As New System.IO.StreamWriter("./tag.txt", False, System.Text.Encoding.GetEncoding("shift_jis"))
+      sw.NewLine = vbCrLf
 
       For i = 1 To defineNumber
 
@@ -543,7 +543,8 @@ Public Class MangaViewerForm
       saveTag()
 
       ' Line order must match the indices init reads.
-      Dim sw As New System.IO.StreamWriter("./save.txt", False, System.Text.Encoding.Default)
+      Dim sw As New System.IO.StreamWriter("./save.txt", False, System.Text.Encoding.GetEncoding("shift_jis"))
+      sw.NewLine = vbCrLf
 
       If mtxtTimerminute.Text <> "" Then
          sw.WriteLine(mtxtTimerminute.Text)
