@@ -20,12 +20,11 @@ Friend Module TestSupport
    End Sub
 
    ''' <summary>Creates the main window into frm, as Sub Main does, and shows it.</summary>
-   Public Function ShowMainForm() As MangaViewerForm
+   Public Sub ShowMainForm()
       frm = New MangaViewerForm
       frm.Show()
       Application.DoEvents()
-      Return frm
-   End Function
+   End Sub
 
    ''' <summary>Draws small JPEG comics of the given numbers into img_taizen.</summary>
    Public Sub DrawComics(ParamArray numbers As Integer())

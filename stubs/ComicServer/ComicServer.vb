@@ -13,7 +13,7 @@ Imports System.Threading
 Public Module ComicServer
 
    Public Sub Main(args As String())
-      Dim listener As TcpListener = Start(CInt(args(0)), CInt(args(1)))
+      Start(CInt(args(0)), CInt(args(1)))
       Console.WriteLine("Serving comics 1 to " & args(0) & " on 127.0.0.1:" & args(1))
       Thread.Sleep(Timeout.Infinite)
    End Sub
