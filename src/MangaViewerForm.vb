@@ -264,8 +264,8 @@ Public Class MangaViewerForm
 
       If System.IO.Directory.Exists("./img_taizen") Then
 
-         ' Nothing is drawn until 500.jpg exists, whatever image i is.
-         If System.IO.File.Exists("./img_taizen/500.jpg") Then
+         ' Nothing is drawn when image i is missing.
+         If System.IO.File.Exists("./img_taizen/" & No_Name(i)) Then
 
             Dim picPath As String = ""
             Dim bmp As Bitmap

@@ -41,7 +41,7 @@ Public Class FileJobTests
    <Fact>
    Public Sub TagRegistrationStoresAndWritesTheTag()
       UseNewWorkFolder()
-      DrawComics(1, 2, 500)
+      DrawComics(1, 2)
       ShowMainForm()
       frm.showPic(2)
       frm.btnTouroku.PerformClick()
@@ -84,7 +84,7 @@ Public Class FileJobTests
    <Fact>
    Public Sub ListClickShowsTheComicAndKeepsTheList()
       UseNewWorkFolder()
-      DrawComics(1, 2, 500)
+      DrawComics(1, 2)
       WriteTwoTags()
       ShowMainForm()
       frm.txtShikihimeName.Text = "九尾"

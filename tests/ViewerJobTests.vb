@@ -33,7 +33,7 @@ Public Class ViewerJobTests
    <Fact>
    Public Sub ViewByNumberShowsComicAndAppliesTimer()
       UseNewWorkFolder()
-      DrawComics(1, 2, 3, 500)
+      DrawComics(1, 2, 3)
       ShowMainForm()
       frm.mtxtViewImage.Text = "2"
       frm.mtxtTimerminute.Text = "0"
@@ -52,7 +52,7 @@ Public Class ViewerJobTests
    <Fact>
    Public Sub PreviousAndNextStepWithinTheComics()
       UseNewWorkFolder()
-      DrawComics(1, 2, 3, 500)
+      DrawComics(1, 2, 3)
       ShowMainForm()
       frm.showPic(2)
       frm.btnRight.PerformClick()
@@ -67,7 +67,7 @@ Public Class ViewerJobTests
    <Fact>
    Public Sub SlideshowTickShowsAComicThatExists()
       UseNewWorkFolder()
-      DrawComics(1, 2, 3, 500)
+      DrawComics(1, 2, 3)
       ShowMainForm()
       frm.intNowViewNo = 0
       Raise(frm.timManga, "OnTick", EventArgs.Empty)
