@@ -643,6 +643,7 @@ Public Class MangaViewerForm
          sp = Split(txt, "#tag")
          Dim sp2 As String()
          Dim sp3 As String
+         Array.Clear(_importedEntries, 0, _importedEntries.Length)
          For i = 1 To sp.Count - 1
             sp2 = sp(i).Split(vbCr)
             sp3 = sp2(2).Substring(1)

@@ -112,8 +112,11 @@ Public Class FileJobTests
       Assert.Equal("白兎", frm.dtFumi(2).str_dtShiki)
       Assert.Contains("#tag" & vbCrLf & "2" & vbCrLf & "白兎" & vbCrLf & "二話" & vbCrLf, File.ReadAllText("tag.txt", ShiftJis))
 
+      frm.dtFumi(2).str_dtShiki = "雪女"
+      File.WriteAllText(dropped, "#tag" & vbCrLf & "1" & vbCrLf & "輝夜" & vbCrLf & "一話" & vbCrLf, ShiftJis)
       AnswerMessageBoxes(DialogResult.OK, drop)
       Assert.Equal("輝夜", frm.dtFumi(1).str_dtShiki)
+      Assert.Equal("雪女", frm.dtFumi(2).str_dtShiki)
 
       File.WriteAllText(dropped, "notes" & vbCrLf, ShiftJis)
       Assert.Equal({"タグテキストじゃないよ"}, AnswerMessageBoxes(DialogResult.OK, drop))
