@@ -290,7 +290,9 @@ Public Class MangaViewerForm
 
             g.Dispose()
 
+            Dim oldImage As Image = picManga.Image
             picManga.Image = bmp
+            If oldImage IsNot Nothing Then oldImage.Dispose()
 
             intNowViewNo = i
 
@@ -341,9 +343,8 @@ Public Class MangaViewerForm
 
       picCount()
 
-      ' Next(n) returns 0 to n-1, and 0 is mapped to 1. With 50 images x lies in 1..49; with no
-      ' images x is 1.
-      Dim x As Integer = r.Next(intMaxPicNo)
+      ' Next(n) returns 0 to n-1, so x lies in 1..n; with no images x is 1.
+      Dim x As Integer = r.Next(intMaxPicNo) + 1
       If x = 0 Then
          x = 1
       End If
@@ -681,7 +682,7 @@ Public Class MangaViewerForm
                dtFumi(i).str_dtStory = _importedEntries(i).str_dtStory
             End If
 
-            If dtFumi(i).str_dtShiki <> "" And _importedEntries(i).str_dtShiki <> "" Then
+            If dtFumi(i).str_dtShiki <> "" And _importedEntries(i).str_dtShiki <> "" And dtFumi(i).str_dtShiki <> _importedEntries(i).str_dtShiki Then
                If kokoroTXT = 0 Then
                   Dim result = Windows.Forms.MessageBox.Show("被っているデータは上書きする？", Application.ProductName, MessageBoxButtons.OKCancel)
                   If result = System.Windows.Forms.DialogResult.OK Then
@@ -698,7 +699,7 @@ Public Class MangaViewerForm
 
             End If
 
-            If dtFumi(i).str_dtStory <> "" And _importedEntries(i).str_dtStory <> "" Then
+            If dtFumi(i).str_dtStory <> "" And _importedEntries(i).str_dtStory <> "" And dtFumi(i).str_dtStory <> _importedEntries(i).str_dtStory Then
                If kokoroTXT = 0 Then
                   Dim result = Windows.Forms.MessageBox.Show("被っているデータは上書きする？", Application.ProductName, MessageBoxButtons.OKCancel)
                   If result = System.Windows.Forms.DialogResult.OK Then
