@@ -345,9 +345,6 @@ Public Class MangaViewerForm
 
       ' Next(n) returns 0 to n-1, so x lies in 1..n; with no images x is 1.
       Dim x As Integer = r.Next(intMaxPicNo) + 1
-      If x = 0 Then
-         x = 1
-      End If
       Dim picName As String = ""
       showPic(x)
 
