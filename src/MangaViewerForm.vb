@@ -143,7 +143,7 @@ Public Class MangaViewerForm
       Next
    End Sub
 
-   Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+   Private Sub MangaViewerForm_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
       AddHandler Application.ApplicationExit, AddressOf Application_ApplicationExit
 
@@ -335,7 +335,7 @@ Public Class MangaViewerForm
 
    End Sub
 
-   Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles timManga.Tick
+   Private Sub timManga_Tick(sender As Object, e As EventArgs) Handles timManga.Tick
       randomManga()
    End Sub
 
@@ -350,7 +350,7 @@ Public Class MangaViewerForm
 
    End Sub
 
-   Private Sub PictureBox1_Click(sender As Object, e As EventArgs) Handles picUpdate.Click
+   Private Sub picUpdate_Click(sender As Object, e As EventArgs) Handles picUpdate.Click
 
       If mtxtViewImage.Text <> "" Then
          If CInt(mtxtViewImage.Text) > 0 Then
@@ -400,7 +400,7 @@ Public Class MangaViewerForm
 
    End Sub
 
-   Private Sub Button1_Click(sender As Object, e As EventArgs) Handles btnTouroku.Click
+   Private Sub btnTouroku_Click(sender As Object, e As EventArgs) Handles btnTouroku.Click
 
       Dim fTR As frmTouroku
 
@@ -452,7 +452,7 @@ Public Class MangaViewerForm
       End If
    End Sub
 
-   Private Sub ListBox1_DrawItem1(sender As System.Object, e As System.Windows.Forms.DrawItemEventArgs) Handles lbox_tag.DrawItem
+   Private Sub lbox_tag_DrawItem(sender As System.Object, e As System.Windows.Forms.DrawItemEventArgs) Handles lbox_tag.DrawItem
 
       e.DrawBackground()
 
@@ -478,7 +478,7 @@ Public Class MangaViewerForm
 
    End Sub
 
-   Private Sub ListBox1_MeasureItem(sender As System.Object, e As System.Windows.Forms.MeasureItemEventArgs) Handles lbox_tag.MeasureItem
+   Private Sub lbox_tag_MeasureItem(sender As System.Object, e As System.Windows.Forms.MeasureItemEventArgs) Handles lbox_tag.MeasureItem
 
       Dim lb As ListBox = CType(sender, ListBox)
 
@@ -627,7 +627,7 @@ Public Class MangaViewerForm
 
    End Sub
 
-   Private Sub Form1_DragDrop(sender As Object, e As DragEventArgs) Handles lbox_tag.DragDrop
+   Private Sub lbox_tag_DragDrop(sender As Object, e As DragEventArgs) Handles lbox_tag.DragDrop
 
       Dim fs As String() = DirectCast(e.Data.GetData(DataFormats.FileDrop), String())
 
