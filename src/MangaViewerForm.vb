@@ -182,13 +182,13 @@ Public Class MangaViewerForm
       If System.IO.File.Exists("./save.txt") Then
          Dim sSS As StreamReader
          sSS = New StreamReader("./save.txt", System.Text.Encoding.GetEncoding("shift_jis"))
-         Dim stringSaveTag As String
-         stringSaveTag = sSS.ReadToEnd()
+         Dim stringSave As String
+         stringSave = sSS.ReadToEnd()
          sSS.Close()
          ' Lines as written by Application_ApplicationExit: minutes, magni, 75% flag, extended
          ' flag, topmost flag. Pieces after the first keep a leading vbLf, hence Substring(1) for
          ' magni.
-         Dim sp As String() = stringSaveTag.Split(vbCr)
+         Dim sp As String() = stringSave.Split(vbCr)
          mtxtTimerminute.Text = sp(0)
          If CInt(mtxtTimerminute.Text) <= 0 Then
             timManga.Enabled = False
@@ -279,10 +279,10 @@ Public Class MangaViewerForm
             Dim photo As Image = Image.FromFile(picPath)
 
 
-            Dim heightW As Double = CDbl(photo.Width) * magni
-            Dim heightH As Double = CDbl(photo.Height) * magni
+            Dim scaledWidth As Double = CDbl(photo.Width) * magni
+            Dim scaledHeight As Double = CDbl(photo.Height) * magni
 
-            g.DrawImage(photo, 0, 0, CInt(heightW), CInt(heightH))
+            g.DrawImage(photo, 0, 0, CInt(scaledWidth), CInt(scaledHeight))
 
             ' Image.FromFile keeps the file locked until disposed. Disposing right after drawing
             ' lets the file be replaced or deleted.
@@ -441,13 +441,13 @@ Public Class MangaViewerForm
          Dim sp() As String = lbox_tag.Text.Split(vbCr)
          ' Items start with "No.<n>" followed by vbCr, so "No.42" gives "42".
          Dim first_tmp_Split As String = sp(0).Substring(3)
-         Dim mirya As Integer = CInt(first_tmp_Split)
+         Dim comicNo As Integer = CInt(first_tmp_Split)
 
          intlboxClick = 1
-         showPic(mirya)
+         showPic(comicNo)
          intlboxClick = 0
          ' Set here as well because showPic changes it only when the image is drawn.
-         intNowViewNo = mirya
+         intNowViewNo = comicNo
 
       End If
    End Sub
@@ -661,7 +661,7 @@ Public Class MangaViewerForm
 
          ' 0 until the user is asked, then 1 to overwrite or -1 to keep. The one answer covers
          ' every later clash in this file.
-         Dim kokoroTXT As Integer = 0
+         Dim overwriteAnswer As Integer = 0
          For i = 1 To defineNumber
 
             If dtFumi(i).str_dtShiki <> "" And _importedEntries(i).str_dtShiki = "" Then
@@ -680,33 +680,33 @@ Public Class MangaViewerForm
             End If
 
             If dtFumi(i).str_dtShiki <> "" And _importedEntries(i).str_dtShiki <> "" And dtFumi(i).str_dtShiki <> _importedEntries(i).str_dtShiki Then
-               If kokoroTXT = 0 Then
+               If overwriteAnswer = 0 Then
                   Dim result = Windows.Forms.MessageBox.Show("被っているデータは上書きする？", Application.ProductName, MessageBoxButtons.OKCancel)
                   If result = System.Windows.Forms.DialogResult.OK Then
-                     kokoroTXT = 1
+                     overwriteAnswer = 1
                   Else
 
-                     kokoroTXT = -1
+                     overwriteAnswer = -1
                   End If
                End If
 
-               If kokoroTXT = 1 Then
+               If overwriteAnswer = 1 Then
                   dtFumi(i).str_dtShiki = _importedEntries(i).str_dtShiki
                End If
 
             End If
 
             If dtFumi(i).str_dtStory <> "" And _importedEntries(i).str_dtStory <> "" And dtFumi(i).str_dtStory <> _importedEntries(i).str_dtStory Then
-               If kokoroTXT = 0 Then
+               If overwriteAnswer = 0 Then
                   Dim result = Windows.Forms.MessageBox.Show("被っているデータは上書きする？", Application.ProductName, MessageBoxButtons.OKCancel)
                   If result = System.Windows.Forms.DialogResult.OK Then
-                     kokoroTXT = 1
+                     overwriteAnswer = 1
                   Else
 
-                     kokoroTXT = -1
+                     overwriteAnswer = -1
                   End If
                End If
-               If kokoroTXT = 1 Then
+               If overwriteAnswer = 1 Then
                   dtFumi(i).str_dtStory = _importedEntries(i).str_dtStory
                End If
             End If
