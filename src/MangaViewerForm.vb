@@ -42,8 +42,7 @@ Public Class MangaViewerForm
 
       ' ダウンロード用フォルダの作成
       If Not System.IO.Directory.Exists("./img_taizen") Then
-         Dim di As System.IO.DirectoryInfo =
-                    System.IO.Directory.CreateDirectory("./img_taizen")
+         System.IO.Directory.CreateDirectory("./img_taizen")
       End If
 
       Dim tobeDownload As String
@@ -67,18 +66,16 @@ Public Class MangaViewerForm
 
          Dim picName As String = ""
          Dim picUrl As String
-         Dim readImagename As String
-         picName = No_Name(CInt(picNo))
+         picName = No_Name(picNo)
 
          If Not System.IO.File.Exists("./img_taizen/" & picName) Then
 
             '画像URL
             picUrl = tobeDownload & picName
-            readImagename = picUrl
             '画像ファイルをインターネットから読み込み
             Dim req As System.Net.HttpWebRequest =
                                   DirectCast(
-                                   System.Net.WebRequest.Create(readImagename),
+                                   System.Net.WebRequest.Create(picUrl),
                                    System.Net.HttpWebRequest)
 
             Try
@@ -249,10 +246,10 @@ Public Class MangaViewerForm
 
       No_Name = ""
       If i >= 100 Then
-         No_Name = "" & i.ToString & ".jpg"
+         No_Name = i.ToString & ".jpg"
       End If
       If i < 100 Then
-         No_Name = "" & i.ToString & ".jpg"
+         No_Name = i.ToString & ".jpg"
       End If
       If i < 10 Then
          No_Name = "0" & i.ToString & ".jpg"
@@ -279,8 +276,8 @@ Public Class MangaViewerForm
             Dim photo As Image = Image.FromFile(picPath)
 
 
-            Dim scaledWidth As Double = CDbl(photo.Width) * magni
-            Dim scaledHeight As Double = CDbl(photo.Height) * magni
+            Dim scaledWidth As Double = photo.Width * magni
+            Dim scaledHeight As Double = photo.Height * magni
 
             g.DrawImage(photo, 0, 0, CInt(scaledWidth), CInt(scaledHeight))
 
@@ -345,7 +342,6 @@ Public Class MangaViewerForm
 
       ' Next(n) returns 0 to n-1, so x lies in 1..n; with no images x is 1.
       Dim x As Integer = r.Next(intMaxPicNo) + 1
-      Dim picName As String = ""
       showPic(x)
 
    End Sub
@@ -440,8 +436,7 @@ Public Class MangaViewerForm
 
          Dim sp() As String = lbox_tag.Text.Split(vbCr)
          ' Items start with "No.<n>" followed by vbCr, so "No.42" gives "42".
-         Dim first_tmp_Split As String = sp(0).Substring(3)
-         Dim comicNo As Integer = CInt(first_tmp_Split)
+         Dim comicNo As Integer = CInt(sp(0).Substring(3))
 
          intlboxClick = 1
          showPic(comicNo)
