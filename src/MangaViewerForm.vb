@@ -203,7 +203,6 @@ Public Class MangaViewerForm
             picManga.Width = 225
             picManga.Height = 708
             lbox_tag.Height = 650
-            btn75sw = 1
          End If
 
          If CInt(sp(3)) = 1 Then
